@@ -91,8 +91,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This runs on a serial-port thread, not the UI thread. It only appends bytes at idx and
-    ''' raises do_it; the drawing is left to the timer.
+    ''' Under .NET this runs on a serial-port thread, not the UI thread; under Mono, which never
+    ''' raises DataReceived, Timer1_Tick calls it. It only appends bytes at idx and raises do_it;
+    ''' the drawing is left to the timer.
     ''' </summary>
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
         Dim myInStr2, tmpstr As String
@@ -244,13 +245,22 @@ Public Class Form1
         sw.Stop()
 
         ' flush the input buffer
-        myInStr2 = SerialPort1.ReadExisting()
+        If SerialPort1.BytesToRead > 0 Then myInStr2 = SerialPort1.ReadExisting()
 
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' The timer polls the flag set by the receive handler, so go always runs on the UI thread.
         ' At 50 ms a finished frame waits at most about one tick.
+        ' Mono never raises DataReceived, so there the timer hands the waiting bytes on.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            Do While SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead > 0
+                SerialPort1_DataReceived(SerialPort1, Nothing)
+            Loop
+            Do While SerialPort2.IsOpen AndAlso SerialPort2.BytesToRead > 0
+                SerialPort2_DataReceived(SerialPort2, Nothing)
+            Loop
+        End If
         If do_it = True Then
             go() ' disable if looking at the input buffer
         End If
