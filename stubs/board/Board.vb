@@ -46,6 +46,11 @@ Module Board
         Return Sample(ch, pan + fine + x \ zoom)
     End Function
 
+    ' The row a channel's trace stands at in column x: 10 rows below its band's top when high, 40 when low.
+    Function Row(ByVal ch As Integer, ByVal x As Integer) As Integer
+        Return 60 + ch * 70 + 40 - SampleAt(ch, x) * 30
+    End Function
+
     ' The next column, in direction dir, where the selected channel changes level.
     Function NextEdge(ByVal dir As Integer) As Integer
         Dim x As Integer = cursor + dir
@@ -68,8 +73,8 @@ Module Board
         Next
         For ch = 0 To Channels - 1
             For x = 0 To 799
-                level = 60 + ch * 70 + 40 - SampleAt(ch, x) * 30
-                last = If(x = 0, level, 60 + ch * 70 + 40 - SampleAt(ch, x - 1) * 30)
+                level = Row(ch, x)
+                last = If(x = 0, level, Row(ch, x - 1))
                 For y = Math.Min(level, last) To Math.Max(level, last)
                     pixels(x, y) = If(ch = channel, 2, 1)
                 Next
