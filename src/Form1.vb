@@ -151,9 +151,11 @@ Public Class Form1
             yadd = 512
             xfill = 512
             If full_size.Checked = True Then
+                ' A row is 1024 pixels (512 bytes) but the picture is 800 wide: draw the first
+                ' 400 bytes and skip the other 112.
                 pixstep = 1
-                yadd = 0
-                xfill = 1024
+                yadd = 112
+                xfill = 800
             End If
         End If
 
@@ -254,12 +256,16 @@ Public Class Form1
         ' At 50 ms a finished frame waits at most about one tick.
         ' Mono never raises DataReceived, so there the timer hands the waiting bytes on.
         If Type.GetType("Mono.Runtime") IsNot Nothing Then
-            Do While SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead > 0
-                SerialPort1_DataReceived(SerialPort1, Nothing)
-            Loop
-            Do While SerialPort2.IsOpen AndAlso SerialPort2.BytesToRead > 0
-                SerialPort2_DataReceived(SerialPort2, Nothing)
-            Loop
+            Try
+                Do While SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead > 0
+                    SerialPort1_DataReceived(SerialPort1, Nothing)
+                Loop
+                Do While SerialPort2.IsOpen AndAlso SerialPort2.BytesToRead > 0
+                    SerialPort2_DataReceived(SerialPort2, Nothing)
+                Loop
+            Catch ex As IOException
+                ' An unplugged line: as under .NET, its data just stop until the port is closed.
+            End Try
         End If
         If do_it = True Then
             go() ' disable if looking at the input buffer
@@ -311,16 +317,17 @@ Public Class Form1
 
         If SerialPort1.IsOpen Then
             SerialPort1.Close()
+            SerialPort2.Close()
 
             Button6.BackColor = Button1.BackColor
             Button6.Text = "Open port"
             ComboBox1.Enabled = True
             ComboBox2.Enabled = True
         Else
-            ' The port name set at load is replaced here by the chosen entry before every open.
-            SerialPort1.PortName = ComboBox1.Text
-            SerialPort1.BaudRate = ComboBox2.Text
             Try
+                ' The port name set at load is replaced here by the chosen entry before every open.
+                SerialPort1.PortName = ComboBox1.Text
+                SerialPort1.BaudRate = ComboBox2.Text
                 SerialPort1.Open()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)

@@ -30,6 +30,12 @@ Public Class FrameTests
             line.Far.Write(Frame(b, a, New String("*"c, 16)), 0, 480)
             Ui.Pump(3000, Function() Shows(f, 0, b))
             Assert.True(Shows(f, 0, b) And Shows(f, 1, a))
+
+            ' XGA rows are 1024 pixels wide: the picture shows the first 800 of each.
+            f.xga.Checked = True
+            line.Far.Write(Frame(a, b, New String("*"c, 16)), 0, 480)
+            Ui.Pump(3000, Function() Shows(f, 0, a))
+            Assert.True(Shows(f, 0, a) And Shows(f, 1, b))
             f.Button6.PerformClick()
             f.Close()
         End Using

@@ -30,21 +30,44 @@ Public Class SerialTests
             Assert.False(f.SerialPort1.IsOpen)
             Assert.Equal("Open port", f.Button6.Text)
             Assert.True(f.ComboBox1.Enabled And f.ComboBox2.Enabled)
+
+            ' A line that ends while open (the board unplugged) stops the frames, not the program.
+            Dim gone As New Line()
+            f.ComboBox1.Text = gone.Name
+            f.Button6.PerformClick()
+            gone.Dispose()
+            Ui.Pump(200)
+            f.Button6.PerformClick()
+            Assert.Equal("Open port", f.Button6.Text)
+            f.ComboBox1.Text = line.Name
+
+            ' In dual mode the second port opens and closes with the first.
+            Using line2 As New Line()
+                f.dual.Checked = True
+                f.SerialPort2.PortName = line2.Name
+                f.SerialPort2.BaudRate = 115200 ' a pty refuses its 12 Mbaud
+                f.Button6.PerformClick()
+                Assert.True(f.SerialPort2.IsOpen)
+                f.Button6.PerformClick()
+                Assert.False(f.SerialPort2.IsOpen)
+            End Using
             f.Close()
         End Using
     End Sub
 
     <Fact>
-    Public Sub A_missing_port_stays_closed_with_a_message()
-        Dim f = Ui.Start(baud:="115200")
-        Dim message As String = Nothing
-        f.ComboBox1.Text = "/dev/ttyUSB-gone"
-        Ui.Answer(Sub(box) message = Ui.Dismiss(box))
-        f.Button6.PerformClick()
-        Assert.NotNull(message)
-        Assert.False(f.SerialPort1.IsOpen)
-        Assert.Equal("Open port", f.Button6.Text)
-        f.Close()
+    Public Sub A_missing_port_or_speed_stays_closed_with_a_message()
+        For Each choice In {({"/dev/ttyUSB-gone", "115200"}), ({"/dev/ttyUSB-gone", ""}), ({"", "115200"})}
+            Dim f = Ui.Start(baud:=choice(1))
+            Dim message As String = Nothing
+            f.ComboBox1.Text = choice(0)
+            Ui.Answer(Sub(box) message = Ui.Dismiss(box))
+            f.Button6.PerformClick()
+            Assert.NotNull(message)
+            Assert.False(f.SerialPort1.IsOpen)
+            Assert.Equal("Open port", f.Button6.Text)
+            f.Close()
+        Next
     End Sub
 
     <Fact>
