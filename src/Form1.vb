@@ -21,7 +21,6 @@ Public Class Form1
         Dim myFound() As String
         Dim i As Integer
         Dim found As Boolean
-        Dim myspd As String
         Dim pos As Integer
         Dim sport As String
 
@@ -45,9 +44,9 @@ Public Class Form1
 
         mys = SerialPort.GetPortNames()
         found = False
-        For Each myspd In mys
-            ComboBox1.Items.Add(myspd)
-            If myspd = My.Settings.last_port Then found = True
+        For Each sport In mys
+            ComboBox1.Items.Add(sport)
+            If sport = My.Settings.last_port Then found = True
         Next
         ' Falls back to the first available port when the saved one is missing. With no ports at
         ' all, the box stays empty.
