@@ -18,10 +18,8 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim mys() As String
-        Dim myFound() As String
         Dim i As Integer
         Dim found As Boolean
-        Dim pos As Integer
         Dim sport As String
 
         ComboBox2.Items.Add("115200")
@@ -95,7 +93,7 @@ Public Class Form1
     ''' the drawing is left to the timer.
     ''' </summary>
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        Dim myInStr2, tmpstr As String
+        Dim myInStr2 As String
         Dim i, n2 As Integer
 
         myInStr2 = SerialPort1.ReadExisting
@@ -130,7 +128,7 @@ Public Class Form1
         Dim x As Integer, y As Integer, pix As Integer, i1 As Integer
         Dim pixstep, yadd, xfill As Integer
         Dim ccount As Integer
-        Dim myInStr2, tmpstr As String
+        Dim myInStr2 As String
         Dim cidx As Integer
         Dim sw As New Stopwatch
 
@@ -436,7 +434,7 @@ Public Class Form1
 
 
     Private Sub SerialPort2_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort2.DataReceived
-        Dim myInStr2, tmpstr As String
+        Dim myInStr2 As String
         Dim i, n2 As Integer
 
         myInStr2 = SerialPort2.ReadExisting
@@ -490,7 +488,7 @@ Public Class Form1
 
     Private Sub dual_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dual.CheckedChanged
         Dim s As String
-        Dim p As Integer, i As Integer
+        Dim p As Integer
 
         ' Checking the box while port 1 is open clears it again. That raises this event a second
         ' time, unchecked, which empties the label.
@@ -524,10 +522,8 @@ Public Class Form1
 
 
     Private Sub p1_font_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles p1_font.Click
-        Dim mystr As String
         Dim result As DialogResult
         Dim counter As Integer
-        Dim istr As Stream
         Dim myfile As Byte()
 
         OpenFileDialog1.Filter = "Dat file (*.dat)|*.dat"
