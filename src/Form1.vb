@@ -128,7 +128,6 @@ Public Class Form1
         Dim x As Integer, y As Integer, pix As Integer, i1 As Integer
         Dim pixstep, yadd, xfill As Integer
         Dim ccount As Integer
-        Dim myInStr2 As String
         Dim cidx As Integer
         Dim sw As New Stopwatch
 
@@ -244,7 +243,7 @@ Public Class Form1
         sw.Stop()
 
         ' flush the input buffer
-        If SerialPort1.BytesToRead > 0 Then myInStr2 = SerialPort1.ReadExisting()
+        If SerialPort1.BytesToRead > 0 Then SerialPort1.ReadExisting()
 
     End Sub
 
@@ -346,7 +345,7 @@ Public Class Form1
             If SerialPort1.IsOpen Then
                 Button6.BackColor = Color.Lime
                 Button6.Text = "Close port"
-                My.Settings.last_port = SerialPort1.PortName.ToString
+                My.Settings.last_port = SerialPort1.PortName
                 My.Settings.last_baud = ComboBox2.Text
                 ComboBox1.Enabled = False
                 ComboBox2.Enabled = False
@@ -365,10 +364,8 @@ Public Class Form1
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         ' capture 
-        Dim mys As String
         ' Sends 1,000,000 "U" characters in one write while the port is open.
-        mys = StrDup(1000000, "U")
-        If SerialPort1.IsOpen Then SerialPort1.Write(mys)
+        If SerialPort1.IsOpen Then SerialPort1.Write(StrDup(1000000, "U"))
 
     End Sub
 
